@@ -235,11 +235,10 @@ Public Class Main
         Dim latest_Date As String = ""
         Try
             For Each file As String In My.Computer.FileSystem.GetFiles(Application.StartupPath & "\Reports", Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.txt")
-                ' The dashes and ".txt" are stripped and the rest is compared as a number; for
-                ' example "1-2-3.txt" becomes 123. The largest value wins. A name that is not
-                ' numeric after this throws, and the Catch ends the scan with whatever was found
-                ' so far.
-                Dim FileModified As String = My.Computer.FileSystem.GetFileInfo(file).Name.Replace("-", "").Replace(".txt", "")
+                ' The dd-MM-yyyy name is compared as the number yyyyMMdd; for example
+                ' "15-12-2026.txt" becomes 20261215. The largest value wins. A name that is not
+                ' such a date throws, and the Catch ends the scan with whatever was found so far.
+                Dim FileModified As String = Date.ParseExact(My.Computer.FileSystem.GetFileInfo(file).Name.Replace(".txt", ""), "dd-MM-yyyy", Nothing).ToString("yyyyMMdd")
                 If FileModified > latest Then
                     latest_Date = file
                     latest = FileModified
@@ -406,7 +405,7 @@ Public Class Main
     Private Sub CheckForUpdatesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdatesToolStripMenuItem.Click
         ' The arguments are the product name, version and language, each prefixed with "-". The
         ' call waits for the updater to exit, so this form is blocked meanwhile.
-        Shell(Application.StartupPath & "\MzUltimateToolsUpdater.exe -" & Application.ProductName & " -" & Application.ProductVersion & " -" & Language, AppWinStyle.Hide, True)
+        Shell(IO.Path.Combine(Application.StartupPath, "MzUltimateToolsUpdater.exe") & " -" & Application.ProductName & " -" & Application.ProductVersion & " -" & Language, AppWinStyle.Hide, True)
     End Sub
 
     Private Sub KryptonButton1_Options(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton3.Click
@@ -694,7 +693,7 @@ Public Class Main
     End Sub
 
     Private Sub KryptonButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton2.Click
-        Process.Start(Application.StartupPath & "\MzRegistryBackup.exe")
+        Process.Start(IO.Path.Combine(Application.StartupPath, "MzRegistryBackup.exe"))
     End Sub
 
     Private Sub KryptonLinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonLinkLabel1.LinkClicked

@@ -1272,7 +1272,7 @@ formsgets:      MyLine = Nothing
 #Region "Registry backup before optimization"
     Private Sub BW_RB_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BW_RB.DoWork
         ' Shell waits for the backup process, so RunWorkerCompleted is raised only after it exits.
-        Shell(Application.StartupPath & "\MzRegistryBackup.exe -b", AppWinStyle.Hide, True)
+        Shell(IO.Path.Combine(Application.StartupPath, "MzRegistryBackup.exe") & " -b", AppWinStyle.Hide, True)
     End Sub
 
     Private Sub BW_RB_End(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BW_RB.RunWorkerCompleted

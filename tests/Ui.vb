@@ -36,9 +36,10 @@ Friend Module TestProcess
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Folder, Path.GetFileName(GetType(TestProcess).Assembly.Location)) & """ " & If(arguments, test.GetType().Name & " " & name)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Folder}
         Using child As Process = Process.Start(start)
-            Dim output As String = child.StandardOutput.ReadToEnd()
+            Dim output As Threading.Tasks.Task(Of String) = child.StandardOutput.ReadToEndAsync()
+            If Not child.WaitForExit(180000) Then child.Kill()
             child.WaitForExit()
-            Assert.True(child.ExitCode = 0, output)
+            Assert.True(child.ExitCode = 0, output.Result)
         End Using
         Return True
     End Function
@@ -54,7 +55,7 @@ Friend Module Ui
     Public Const ToolsKey As String = "HKEY_CURRENT_USER\Software\Gartalin Ultimate Tools"
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly answers As New Queue(Of DialogResult)
-    Private ReadOnly answered As New HashSet(Of Form)
+    Private ReadOnly answered As New Dictionary(Of Form, DialogResult)
     Private WithEvents Answerer As New Timer With {.Interval = 50}
 
     Private ReadOnly Property Forms As Object
@@ -82,6 +83,7 @@ Friend Module Ui
         Next
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Gartalin Ultimate Tools", False)
         If Directory.Exists(Application.StartupPath & "/Reports") Then Directory.Delete(Application.StartupPath & "/Reports", True)
+        File.Delete(Application.StartupPath & "/stand-ins.log")
     End Sub
 
     ''' <summary>Answers the next message boxes with these results, in turn.</summary>
@@ -94,11 +96,16 @@ Friend Module Ui
 
     Private Sub AnswerOpenBox() Handles Answerer.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If box.GetType().Name <> "MessageBoxForm" OrElse Not box.Visible Then Continue For
-            If answers.Count > 0 AndAlso answered.Add(box) Then
-                Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                box.DialogResult = answers.Dequeue()
+            If Not {"MessageBoxForm", "About"}.Contains(box.GetType().Name) OrElse Not box.Visible Then Continue For
+            If Not answered.ContainsKey(box) AndAlso answers.Count > 0 Then
+                Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, box.Name, CStr(text.GetValue(box))))
+                answered(box) = answers.Dequeue()
+                Dim shown As Form = box
+                AddHandler shown.VisibleChanged, Sub() If Not shown.Visible Then answered.Remove(shown)
             End If
+            ' Given again at each tick until the box has closed: one given before its loop runs is lost.
+            If answered.ContainsKey(box) Then box.DialogResult = answered(box)
         Next
     End Sub
 
@@ -113,6 +120,39 @@ Friend Module Ui
     ''' <summary>A control of a form, found by its name.</summary>
     Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>A member of the program that the tests cannot reach by name, such as a form's menu.</summary>
+    Public Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Return CType(owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner), T)
+    End Function
+
+    ''' <summary>Opens the Settings menu with the Settings button.</summary>
+    Public Function OpenSettings(ByVal window As Main) As ContextMenuStrip
+        Find(Of Button)(window, "KryptonButton3").PerformClick()
+        Application.DoEvents()
+        Return Member(Of ContextMenuStrip)(window, "ContextMenuStrip2")
+    End Function
+
+    ''' <summary>The texts of a menu's items, and which of them are ticked.</summary>
+    Public Function Items(ByVal menu As ToolStripMenuItem) As String()
+        Return menu.DropDownItems.OfType(Of ToolStripMenuItem).Select(Function(item) item.Text & If(item.Checked, " *", "")).ToArray()
+    End Function
+
+    ''' <summary>Clicks the item of a menu that has this text.</summary>
+    Public Sub Choose(ByVal menu As ToolStripMenuItem, ByVal text As String)
+        menu.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(item) item.Text = text).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The lines that the stand-ins of the other programs have logged, waiting a while for them.</summary>
+    Public Function StandInsLog(ByVal lines As Integer) As String()
+        Dim log As String = Application.StartupPath & "/stand-ins.log"
+        For attempt As Integer = 1 To 100
+            If File.Exists(log) AndAlso File.ReadAllLines(log).Length >= lines Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return File.ReadAllLines(log)
     End Function
 
     ''' <summary>The text of a tag in Languages\English.xml.</summary>
