@@ -336,8 +336,8 @@ Partial Public Class OptDlg
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++ I/O page lock limit ++++++'
         Dim TotalMemoryCombined As Integer = 0
-        If TotalMemory < 256 Then TotalMemoryCombined = 65536
         If TotalMemory < 512 Then TotalMemoryCombined = 262144
+        If TotalMemory < 256 Then TotalMemoryCombined = 65536
         If TotalMemory > 512 Then TotalMemoryCombined = 393216
         Add_New_Item(Main.kernelt(8), TotalMemoryCombined, 11)
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management", "IoPageLockLimit", TotalMemoryCombined, RegistryValueKind.DWord)

@@ -2,13 +2,8 @@ Imports System.Reflection
 Imports ComponentFactory.Krypton.Toolkit
 
 Public Class MainTests
-    Implements IDisposable
 
     Public Sub New()
-        Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
         Reset()
     End Sub
 

@@ -9,32 +9,39 @@ Imports System.Reflection
 ''' </summary>
 Friend Module TestProcess
 
-    Private ReadOnly Folder As String = Path.GetDirectoryName(GetType(TestProcess).Assembly.Location)
+    ''' <summary>The tests' folder, where the program and its files are.</summary>
+    Public ReadOnly Folder As String = Path.GetDirectoryName(GetType(TestProcess).Assembly.Location)
 
     ''' <summary>Runs the test named in the arguments, as a user starts the program: -optok alone is that job's test.</summary>
     Public Function Main(ByVal args() As String) As Integer
         If args.Length = 1 Then args = {"MainTests", "OptOkShowsTheLoadOkMessageAndCloses"}
         Dim type As Type = GetType(TestProcess).Assembly.GetType("MzUltimateBooster.Tests." & args(0))
-        Dim test As Object = Activator.CreateInstance(type)
         Try
-            type.GetMethod(args(1)).Invoke(test, Nothing)
+            type.GetMethod(args(1)).Invoke(Activator.CreateInstance(type), Nothing)
             Return 0
         Catch ex As Reflection.TargetInvocationException
             Console.WriteLine(ex.InnerException)
             Return 1
-        Finally
-            CType(test, IDisposable).Dispose()
         End Try
     End Function
+
+    ''' <summary>Whether this is the process started from this folder, where the tests run.</summary>
+    Public ReadOnly Property InProgramFolder As Boolean
+        Get
+            Return Application.StartupPath = Folder
+        End Get
+    End Property
 
     ''' <summary>
     ''' In the test host, runs the calling test in a process started from this folder, fails when it
     ''' fails, and returns True; in that process, returns False and the test goes on.
     ''' </summary>
     Public Function RanInProgramFolder(ByVal test As Object, Optional ByVal arguments As String = Nothing, <Runtime.CompilerServices.CallerMemberName> Optional ByVal name As String = "") As Boolean
-        If Application.StartupPath = Folder Then Return False
+        If InProgramFolder Then Return False
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Folder, Path.GetFileName(GetType(TestProcess).Assembly.Location)) & """ " & If(arguments, test.GetType().Name & " " & name)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Folder}
+        ' The stand-ins that the program calls by name (sc, netsh) are on its PATH.
+        start.EnvironmentVariables("PATH") = Path.GetFullPath(Path.Combine(Folder, "../../../../stubs/path")) & ":" & start.EnvironmentVariables("PATH")
         Using child As Process = Process.Start(start)
             Dim output As Threading.Tasks.Task(Of String) = child.StandardOutput.ReadToEndAsync()
             If Not child.WaitForExit(180000) Then child.Kill()
@@ -53,6 +60,9 @@ End Module
 Friend Module Ui
 
     Public Const ToolsKey As String = "HKEY_CURRENT_USER\Software\Gartalin Ultimate Tools"
+    Public Const Scratch As String = "/tmp/MzUltimateBooster.Tests/"
+    ''' <summary>A form to close once every answer is given and no box is open, such as OptDlg at its end.</summary>
+    Public CloseOnceAnswered As String
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly answers As New Queue(Of DialogResult)
     Private ReadOnly answered As New Dictionary(Of Form, DialogResult)
@@ -70,18 +80,15 @@ Friend Module Ui
         Return CType(Forms.GetType().GetProperty(name).GetValue(Forms), Form)
     End Function
 
-    ''' <summary>Starts afresh: no forms, the scratch folders empty, no answers left.</summary>
+    ''' <summary>
+    ''' Starts afresh, in the process that runs the test and before it reads the registry: the
+    ''' scratch folders, the registry, the reports and the stand-ins' log are emptied.
+    ''' </summary>
     Public Sub Reset()
-        For Each name As String In {"OptDlg", "About", "Main"}
-            Forms.GetType().GetProperty(name).SetValue(Forms, Nothing)
+        If Not InProgramFolder Then Return
+        For Each folder As String In {"tmp", "windir", "appdata", "home", "registry"}
+            If Directory.Exists(Scratch & folder) Then Directory.Delete(Scratch & folder, True)
         Next
-        answers.Clear()
-        Messages.Clear()
-        For Each folder As String In {"tmp", "windir", "appdata"}
-            Dim path As String = "/tmp/MzUltimateBooster.Tests/" & folder
-            If Directory.Exists(path) Then Directory.Delete(path, True)
-        Next
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Gartalin Ultimate Tools", False)
         If Directory.Exists(Application.StartupPath & "/Reports") Then Directory.Delete(Application.StartupPath & "/Reports", True)
         File.Delete(Application.StartupPath & "/stand-ins.log")
     End Sub
@@ -95,6 +102,9 @@ Friend Module Ui
     End Sub
 
     Private Sub AnswerOpenBox() Handles Answerer.Tick
+        If answers.Count = 0 AndAlso answered.Count = 0 AndAlso CloseOnceAnswered IsNot Nothing Then
+            Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(form) form.Name = CloseOnceAnswered)?.Close()
+        End If
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not {"MessageBoxForm", "About"}.Contains(box.GetType().Name) OrElse Not box.Visible Then Continue For
             If Not answered.ContainsKey(box) AndAlso answers.Count > 0 Then
@@ -158,7 +168,7 @@ Friend Module Ui
     ''' <summary>The text of a tag in Languages\English.xml.</summary>
     Public Function English(ByVal tag As String) As String
         Dim doc As New Xml.XmlDocument
-        doc.Load(Application.StartupPath & "/Languages/English.xml")
+        doc.Load(Folder & "/Languages/English.xml")
         Return doc.SelectSingleNode("MzUltimateTools/MzUltimateBooster/" & tag).InnerText
     End Function
 
