@@ -38,6 +38,36 @@ Friend Module Optimization
         File.WriteAllText(Profiles & "/one.default/prefs.js", "user_pref(""browser.startup.page"", 1);")
     End Sub
 
+    ''' <summary>The folder of the registry's hives, in the scratch folder that SystemRoot names.</summary>
+    Public ReadOnly Property Config As String
+        Get
+            Return Environment.GetEnvironmentVariable("SystemRoot") & "/System32/config/"
+        End Get
+    End Property
+
+    ''' <summary>A hive's file: this many bytes of data, then this many zero bytes.</summary>
+    Public Function Hive(ByVal data As Integer, ByVal zeros As Integer) As Byte()
+        Return Enumerable.Repeat(CByte(AscW("r"c)), data).Concat(New Byte(zeros - 1) {}).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The hive list as Windows keeps it, and the hives' files with zero tails: SYSTEM and SOFTWARE,
+    ''' and SAM with a leftover SAM.tmp; a user's hive and HARDWARE have no file.
+    ''' </summary>
+    Public Sub SeedHives()
+        Directory.CreateDirectory(Config)
+        File.WriteAllBytes(Config & "SYSTEM", Hive(1000, 3096))
+        File.WriteAllBytes(Config & "SOFTWARE", Hive(2000, 6192))
+        File.WriteAllBytes(Config & "SAM", Hive(500, 500))
+        File.WriteAllBytes(Config & "SAM.tmp", Hive(10, 0))
+        Dim hivelist As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\hivelist"
+        For Each name As String In {"SYSTEM", "SOFTWARE", "SAM"}
+            Registry.SetValue(hivelist, "\REGISTRY\MACHINE\" & name, "\Device\HarddiskVolume1\Windows\System32\config\" & name)
+        Next
+        Registry.SetValue(hivelist, "\REGISTRY\USER\S-1-5-18", "\Device\HarddiskVolume1\Windows\System32\config\DEFAULT")
+        Registry.SetValue(hivelist, "\REGISTRY\MACHINE\HARDWARE", "")
+    End Sub
+
     ''' <summary>
     ''' Chooses the options (all of them checked, or none) and both lists, then Start Boost: the
     ''' question is answered OK, the restart question Cancel, and the dialog is closed at its end.
@@ -71,6 +101,7 @@ Public Class FullRun
     Public Sub Run()
         Reset()
         SeedWindows()
+        SeedHives()
         Optimize(3, 1, True)
         Assert.Equal({English("anyo"), English("resrt")}, Messages)
     End Sub
@@ -155,10 +186,22 @@ Public Class OptimizationTests
     End Sub
 
     <Fact>
-    Public Sub TheBootFilesAndRegistryStagesReport()
+    Public Sub TheBootFilesStageReportsItsEnd()
         Dim lines As New List(Of String)(Report())
         Assert.Equal(English("done"), lines(lines.IndexOf(English("dbf1")) + 1))
-        Assert.Contains(English("drf2") & " 0 KB", lines)
+    End Sub
+
+    <Fact>
+    Public Sub TheHivesAreReplacedByTheirCompactedCopies()
+        ' 3096 and 6192 zero bytes are 9288 bytes, 9 KB.
+        Assert.Contains(English("drf2") & " 9 KB", Report())
+        Assert.Equal(Hive(1000, 0), File.ReadAllBytes(Config & "SYSTEM"))
+        Assert.Equal(Hive(1000, 3096), File.ReadAllBytes(Config & "SYSTEM.bak"))
+        Assert.Equal(Hive(2000, 0), File.ReadAllBytes(Config & "SOFTWARE"))
+        Assert.Equal(Hive(2000, 6192), File.ReadAllBytes(Config & "SOFTWARE.bak"))
+        ' SAM.tmp was there before the run, so SAM was not saved; the dialog deleted it on closing.
+        Assert.Equal(Hive(500, 500), File.ReadAllBytes(Config & "SAM"))
+        Assert.Equal({"SAM", "SOFTWARE", "SOFTWARE.bak", "SYSTEM", "SYSTEM.bak"}, Directory.GetFiles(Config).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
     End Sub
 
 End Class
@@ -222,6 +265,18 @@ Public Class OptimizationBranchTests
         Application.DoEvents()
         Assert.Empty(Messages)
         Assert.Same(connections, window.ActiveControl)
+    End Sub
+
+    <Fact>
+    Public Sub TheNextRunDeletesTheBackupsOfTheHives()
+        If RanInProgramFolder(Me) Then Return
+        SeedHives()
+        File.WriteAllBytes(Config & "SYSTEM.bak", Hive(1, 0))
+        File.WriteAllBytes(Config & "SAM.bak", Hive(1, 0))
+        StartMain()
+        Dim dialog As Form = DefaultForm("OptDlg")
+        dialog.GetType().GetMethod("OptDlg_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
+        Assert.Equal({"SAM", "SAM.tmp", "SOFTWARE", "SYSTEM"}, Directory.GetFiles(Config).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
     End Sub
 
     ''' <summary>A service's Start value as the registry's file holds it.</summary>

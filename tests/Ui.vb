@@ -86,7 +86,7 @@ Friend Module Ui
     ''' </summary>
     Public Sub Reset()
         If Not InProgramFolder Then Return
-        For Each folder As String In {"tmp", "windir", "appdata", "home", "registry"}
+        For Each folder As String In {"tmp", "windir", "appdata", "home", "registry", "drive"}
             If Directory.Exists(Scratch & folder) Then Directory.Delete(Scratch & folder, True)
         Next
         If Directory.Exists(Application.StartupPath & "/Reports") Then Directory.Delete(Application.StartupPath & "/Reports", True)
