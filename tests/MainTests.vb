@@ -17,6 +17,8 @@ Public Class MainTests
         Assert.Equal(English("ctf"), Find(Of KryptonCheckBox)(window, "KryptonCheckBox1").Text)
         Assert.Equal(English("mno"), Find(Of KryptonHeaderGroup)(window, "KryptonHeaderGroup1").ValuesPrimary.Heading)
         Assert.Equal(English("nvr"), Find(Of KryptonLinkLabel)(window, "KryptonLinkLabel2").Text)
+        ' There is no Firefox profiles folder, so its option is off.
+        Assert.False(Find(Of CheckBox)(window, "KryptonCheckBox5").Enabled)
         Dim connections As KryptonComboBox = Find(Of KryptonComboBox)(window, "KryptonComboBox1")
         Assert.Equal(11, connections.Items.Count)
         Assert.Equal("DSL (" & English("upto") & " 768 kbps)", connections.Items(1))

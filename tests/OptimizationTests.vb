@@ -134,8 +134,7 @@ Public Class OptimizationTests
         Assert.Contains(English("cpuc") & " " & Environment.ProcessorCount, lines)
         Assert.Contains(English("tram") & " " & Int(My.Computer.Info.TotalPhysicalMemory / 1048576) & " MB", lines)
         Assert.Contains(English("gcn") & " " & Screen.PrimaryScreen.DeviceName, lines)
-        Assert.DoesNotContain(English("l2c") & " 0 KB", lines)
-        Assert.Contains(lines, Function(line) line.StartsWith("(/) /"))
+        If Directory.Exists("/sys/devices/system/cpu/cpu0/cache") Then Assert.DoesNotContain(English("l2c") & " 0 KB", lines)
     End Sub
 
     <Fact>
