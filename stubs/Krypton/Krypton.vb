@@ -22,12 +22,10 @@ Namespace ComponentFactory.Krypton.Toolkit
     End Enum
 
     Public Enum HeaderStyle
-        Primary
         Secondary
     End Enum
 
     Public Enum LabelStyle
-        NormalControl
         TitleControl
         TitlePanel
     End Enum
