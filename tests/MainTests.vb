@@ -146,7 +146,7 @@ Public Class MainTests
         OpenSettings(window).Close()
         Member(Of ToolStripMenuItem)(window, "CheckForUpdatesToolStripMenuItem").PerformClick()
         ' The updater is waited for, and gets the running program's name and version.
-        Assert.Equal("MzUltimateToolsUpdater -" & Application.ProductName & " -" & Application.ProductVersion & " -English", File.ReadAllLines(Application.StartupPath & "/stand-ins.log")(1))
+        Assert.Equal("MzUltimateToolsUpdater -" & Application.ProductName & " -" & Application.ProductVersion & " -English", StandInsLog(2)(1))
     End Sub
 
 End Class

@@ -121,7 +121,7 @@ Public Class OptimizationTests
 
     <Fact>
     Public Sub TheRegistryIsBackedUpFirst()
-        Assert.Equal({"MzRegistryBackup -b"}, File.ReadAllLines(Folder & "/stand-ins.log"))
+        Assert.Equal({"MzRegistryBackup -b"}, StandInsLog(1))
         Dim lines As New List(Of String)(Report())
         Assert.True(lines.IndexOf(English("rbok")) > lines.IndexOf(English("bku1")))
         Assert.True(lines.IndexOf(English("sdps")) > lines.IndexOf(English("rbok")))

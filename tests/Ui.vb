@@ -90,7 +90,7 @@ Friend Module Ui
             If Directory.Exists(Scratch & folder) Then Directory.Delete(Scratch & folder, True)
         Next
         If Directory.Exists(Application.StartupPath & "/Reports") Then Directory.Delete(Application.StartupPath & "/Reports", True)
-        File.Delete(Application.StartupPath & "/stand-ins.log")
+        File.Delete(Folder & "/stand-ins.log")
     End Sub
 
     ''' <summary>Answers the next message boxes with these results, in turn.</summary>
@@ -157,7 +157,7 @@ Friend Module Ui
 
     ''' <summary>The lines that the stand-ins of the other programs have logged, waiting a while for them.</summary>
     Public Function StandInsLog(ByVal lines As Integer) As String()
-        Dim log As String = Application.StartupPath & "/stand-ins.log"
+        Dim log As String = Folder & "/stand-ins.log"
         For attempt As Integer = 1 To 100
             If File.Exists(log) AndAlso File.ReadAllLines(log).Length >= lines Then Exit For
             Threading.Thread.Sleep(100)
