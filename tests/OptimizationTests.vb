@@ -6,6 +6,7 @@ Friend Module Optimization
 
     Public Const Services As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\"
     Public Const Tcpip As String = Services & "Tcpip\Parameters"
+    Public Const Memory As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management"
 
     Public ReadOnly Property Profiles As String
         Get
@@ -44,6 +45,11 @@ Friend Module Optimization
             Return Environment.GetEnvironmentVariable("SystemRoot") & "/System32/config/"
         End Get
     End Property
+
+    ''' <summary>The names of the files in the hives' folder, in order.</summary>
+    Public Function ConfigFiles() As String()
+        Return Directory.GetFiles(Config).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal).ToArray()
+    End Function
 
     ''' <summary>A hive's file: this many bytes of data, then this many zero bytes.</summary>
     Public Function Hive(ByVal data As Integer, ByVal zeros As Integer) As Byte()
@@ -141,11 +147,10 @@ Public Class OptimizationTests
     Public Sub TheRegistryTweaksAreWritten()
         Dim lines As String() = Report()
         Dim cache As Integer = CInt(lines.Single(Function(line) line.StartsWith(English("ct1"))).Split(" "c).Reverse().ElementAt(1))
-        Dim memory As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management"
-        Assert.Equal(cache, Registry.GetValue(memory, "SecondLevelDataCache", Nothing))
+        Assert.Equal(cache, Registry.GetValue(Memory, "SecondLevelDataCache", Nothing))
         Assert.Equal(40, Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\PriorityControl", "Win32PrioritySeparation", Nothing))
-        Assert.Equal(1, Registry.GetValue(memory, "DisablePagingExecutive", Nothing))
-        Assert.Equal(3, Registry.GetValue(memory & "\PrefetchParameters", "EnablePrefetcher", Nothing))
+        Assert.Equal(1, Registry.GetValue(Memory, "DisablePagingExecutive", Nothing))
+        Assert.Equal(3, Registry.GetValue(Memory & "\PrefetchParameters", "EnablePrefetcher", Nothing))
         Assert.Equal("1", Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "AutoEndTasks", Nothing))
         Assert.Equal("31", Registry.GetValue("HKEY_USERS\.DEFAULT\Control Panel\Desktop", "KeyboardSpeed", Nothing))
         ' Vista/7 here: its error reporting value, and none of the XP branch.
@@ -200,7 +205,7 @@ Public Class OptimizationTests
         Assert.Equal(Hive(2000, 6192), File.ReadAllBytes(Config & "SOFTWARE.bak"))
         ' SAM.tmp was there before the run, so SAM was not saved; the dialog deleted it on closing.
         Assert.Equal(Hive(500, 500), File.ReadAllBytes(Config & "SAM"))
-        Assert.Equal({"SAM", "SOFTWARE", "SOFTWARE.bak", "SYSTEM", "SYSTEM.bak"}, Directory.GetFiles(Config).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
+        Assert.Equal({"SAM", "SOFTWARE", "SOFTWARE.bak", "SYSTEM", "SYSTEM.bak"}, ConfigFiles())
     End Sub
 
 End Class
@@ -242,12 +247,11 @@ Public Class OptimizationBranchTests
         If RanInProgramFolder(Me) Then Return
         StartMain()
         Dim dialog As Form = DefaultForm("OptDlg")
-        Dim memory As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management"
         Dim executive As String = "HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Executive"
         For Each size As Object() In {New Object() {200, 65536, 1, 3, 7}, New Object() {800, 393216, 0, 7, 12}, New Object() {2048, 393216, 0, 16, 16}}
             dialog.GetType().GetField("TotalMemory", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(dialog, size(0))
             dialog.GetType().GetMethod("Apply_Kernel_Tweaks", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
-            Assert.Equal({size(1), size(2), size(3), size(4)}, {Registry.GetValue(memory, "IoPageLockLimit", Nothing),
+            Assert.Equal({size(1), size(2), size(3), size(4)}, {Registry.GetValue(Memory, "IoPageLockLimit", Nothing),
                 Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer", "AlwaysUnloadDLL", Nothing),
                 Registry.GetValue(executive, "AdditionalDelayedWorkerThreads", Nothing), Registry.GetValue(executive, "AdditionalCriticalWorkerThreads", Nothing)})
         Next
@@ -275,7 +279,7 @@ Public Class OptimizationBranchTests
         StartMain()
         Dim dialog As Form = DefaultForm("OptDlg")
         dialog.GetType().GetMethod("OptDlg_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, Nothing)
-        Assert.Equal({"SAM", "SAM.tmp", "SOFTWARE", "SYSTEM"}, Directory.GetFiles(Config).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
+        Assert.Equal({"SAM", "SAM.tmp", "SOFTWARE", "SYSTEM"}, ConfigFiles())
     End Sub
 
     ''' <summary>A service's Start value as the registry's file holds it.</summary>
