@@ -97,7 +97,10 @@ Friend Module Optimization
 
 End Module
 
-''' <summary>One run with every option, a DSL connection (up to 2 Mbps) and the home usage.</summary>
+''' <summary>
+''' One run with every option, a DSL connection (up to 2 Mbps) and the home usage; then Start
+''' Boost again in the same window, before the restart, which is refused.
+''' </summary>
 Public Class FullRun
 
     Public Sub New()
@@ -109,7 +112,14 @@ Public Class FullRun
         SeedWindows()
         SeedHives()
         Optimize(3, 1, True)
-        Assert.Equal({English("anyo"), English("resrt")}, Messages)
+        ' What the second Start Boost started would show within two seconds.
+        Answer(DialogResult.OK, DialogResult.OK)
+        Find(Of Button)(DefaultForm("Main"), "KryptonButton1").PerformClick()
+        For tick As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal({English("anyo"), English("resrt"), English("anyo"), English("orest")}, Messages)
     End Sub
 
 End Class
@@ -131,6 +141,12 @@ Public Class OptimizationTests
         Dim lines As New List(Of String)(Report())
         Assert.True(lines.IndexOf(English("rbok")) > lines.IndexOf(English("bku1")))
         Assert.True(lines.IndexOf(English("sdps")) > lines.IndexOf(English("rbok")))
+    End Sub
+
+    <Fact>
+    Public Sub StartBoostAgainBeforeTheRestartIsRefusedAndRunsNothing()
+        Assert.Single(StandInsLog(1))
+        Assert.Single(Report(), English("ok1"))
     End Sub
 
     <Fact>

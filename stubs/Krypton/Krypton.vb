@@ -71,8 +71,27 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Property Image As Image
     End Class
 
+    ''' <summary>
+    ''' A form closed during its own Load (the close not cancelled) is not shown and raises no
+    ''' Shown, as in .NET; Mono raises Shown all the same, so it is kept back here.
+    ''' </summary>
     Public Class KryptonForm
         Inherits Form
+        Private loading As Boolean
+        Private closedInLoad As Boolean
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            closedInLoad = False
+            loading = True
+            MyBase.OnLoad(e)
+            loading = False
+        End Sub
+        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            MyBase.OnFormClosing(e)
+            If loading AndAlso Not e.Cancel Then closedInLoad = True
+        End Sub
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            If Not closedInLoad Then MyBase.OnShown(e)
+        End Sub
     End Class
 
     Public Class KryptonPanel
