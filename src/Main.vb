@@ -9,6 +9,9 @@ Public Class Main
 
     Dim last_report As String
 
+    ' Set by Load_Options: a window closed before it (a second copy, no language file) saves nothing.
+    Dim options_loaded As Boolean
+
     Private Sub Me_Load() Handles MyBase.Load
 
         ' Lets Windows raise this process's priority briefly while its window has focus.
@@ -40,7 +43,7 @@ Public Class Main
         ' translated "loadok" text, then closes.
         If strArgs = "-optok" Then
             Me.Hide()
-            KryptonMessageBox.Show(load_values(1), "Gartalin Ultimate Booster", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            KryptonMessageBox.Show(load_values(1), "Gartalin Ultimate Booster", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
         End If
 
@@ -68,6 +71,7 @@ Public Class Main
     Public int7(5) As String
 
     Private Sub Load_Options()
+        options_loaded = True
         ' Any exception stops the remaining steps silently, leaving the later controls as they
         ' were.
         Try
@@ -176,6 +180,8 @@ Public Class Main
     End Sub
 
     Private Sub Me_Closing() Handles MyBase.FormClosing
+
+        If Not options_loaded Then Exit Sub
 
         ' _temps
 

@@ -99,9 +99,14 @@ Partial Public Class OptDlg
 
     ''' <summary>
     ''' Parameters are untyped Objects, so registry values, integers and Nothing can all be passed.
-    ''' Icon_Index is an index into ImageList1, whose key names are set in the designer.
+    ''' Icon_Index is an index into ImageList1, whose key names are set in the designer. Called
+    ''' from a worker, it runs again on the UI thread, which owns the list.
     ''' </summary>
     Private Sub Add_New_Item(ByVal new_item, ByVal description, ByVal Icon_Index)
+        If InvokeRequired Then
+            Invoke(New Action(Of Object, Object, Object)(AddressOf Add_New_Item), new_item, description, Icon_Index)
+            Exit Sub
+        End If
         Dim My_item As New ComponentFactory.Krypton.Toolkit.KryptonListItem
         My_item.LongText = description
         My_item.ShortText = new_item
@@ -109,11 +114,15 @@ Partial Public Class OptDlg
         KryptonListBox1.Items.Add(My_item)
         ' Selecting the newest item keeps it scrolled into view.
         KryptonListBox1.SelectedItem() = My_item
-        ' Every report line pauses the calling thread for 350 ms. On the UI thread this freezes
-        ' the dialog, and the Windows stage alone adds about 7 seconds for its 20 items.
+        ' Every report line pauses the UI thread for 350 ms. This freezes the dialog, and the
+        ' Windows stage alone adds about 7 seconds for its 20 items.
         System.Threading.Thread.Sleep(350)
     End Sub
     Private Sub Add_New_Title(ByVal Title_Name, ByVal Icon_Index)
+        If InvokeRequired Then
+            Invoke(New Action(Of Object, Object)(AddressOf Add_New_Title), Title_Name, Icon_Index)
+            Exit Sub
+        End If
         Dim MY_Blank_line As New ComponentFactory.Krypton.Toolkit.KryptonListItem
         MY_Blank_line.ShortText = ""
         ' The same blank item instance is added twice, giving two empty rows before each title.
@@ -175,10 +184,10 @@ Partial Public Class OptDlg
         Add_New_Title(Main.dtct(5), 9)
         Detect_Hard_Disks()
         ProgressBar2.PerformStep()
-        ' Only the first character of the version string is compared, e.g. "6.1.7601.65536" gives
-        ' 6 and sets the flag. Windows_Vista_7 is assigned nowhere else, so the Windows, services,
+        ' The major version is compared, e.g. "6.1.7601.65536" gives 6 and "10.0.19045.0" gives 10,
+        ' and sets the flag. Windows_Vista_7 is assigned nowhere else, so the Windows, services,
         ' internet and boot stages that read it depend on this running first.
-        If CDbl(My.Computer.Info.OSVersion.Remove(1)) >= 6 Then Windows_Vista_7 = True
+        If CDbl(My.Computer.Info.OSVersion.Split("."c)(0)) >= 6 Then Windows_Vista_7 = True
     End Sub
 
     Private Sub Detect_System_Directories()
@@ -239,7 +248,7 @@ Partial Public Class OptDlg
             TotalMemory = Int(My.Computer.Info.TotalPhysicalMemory / 1048576)
             Add_New_Item(Main.dtct(19), TotalMemory & " MB" _
                          , 12)
-            Add_New_Item(Main.dtct(20), Int(My.Computer.Info.TotalVirtualMemory / 1048576) & " MB" _
+            Add_New_Item(Main.dtct(20), Int(My.Computer.Info.AvailablePhysicalMemory / 1048576) & " MB" _
                          , 12)
             Add_New_Item(Main.dtct(21), Int(My.Computer.Info.TotalVirtualMemory / 1048576) & " MB" _
                          , 12)
@@ -338,7 +347,7 @@ Partial Public Class OptDlg
         Dim TotalMemoryCombined As Integer = 0
         If TotalMemory < 512 Then TotalMemoryCombined = 262144
         If TotalMemory < 256 Then TotalMemoryCombined = 65536
-        If TotalMemory > 512 Then TotalMemoryCombined = 393216
+        If TotalMemory >= 512 Then TotalMemoryCombined = 393216
         Add_New_Item(Main.kernelt(8), TotalMemoryCombined, 11)
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management", "IoPageLockLimit", TotalMemoryCombined, RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
@@ -698,6 +707,7 @@ formsgets:      MyLine = Nothing
             ' Every window size in this table is an exact multiple of the profile's MTU minus 40,
             ' e.g. 34848 = 24 × 1452, 4288 = 8 × 536 and 186880 = 128 × 1460. An index outside 0
             ' to 9 that reaches this method leaves the MTU and window at 0 and both flags False.
+            ' Prof_ttl is set where the window is over 64 KB, which needs window scaling.
             Prof_time = False
             Prof_window = 4288
             Prof_ttl = False
@@ -718,18 +728,22 @@ formsgets:      MyLine = Nothing
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 69696
+            Prof_ttl = True
         ElseIf aaa_internet_speed = 5 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 92928
+            Prof_ttl = True
         ElseIf aaa_internet_speed = 6 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 185856
+            Prof_ttl = True
         ElseIf aaa_internet_speed = 7 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 371712
+            Prof_ttl = True
         ElseIf aaa_internet_speed = 8 Then
             Prof_time = False
             Prof_window = 11616
@@ -737,6 +751,7 @@ formsgets:      MyLine = Nothing
         ElseIf aaa_internet_speed = 9 Then
             Prof_time = True
             Prof_window = 186880
+            Prof_ttl = True
             Prof_mtu = 1500
         End If
         If Prof_time = True Then
@@ -805,7 +820,7 @@ formsgets:      MyLine = Nothing
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "TcpTimedWaitDelay", "30", RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++ Start Increase Number of connections to one host ( peer to peer apps) ++++++'
-        Add_New_Item(Main.irnt(15), Prof_window, 11)
+        Add_New_Item(Main.irnt(15), "8", 11)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "MaxConnectionsPerServer", "8", RegistryValueKind.DWord)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "MaxConnectionsPer1_0Server", "8", RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
@@ -867,8 +882,8 @@ formsgets:      MyLine = Nothing
                 End If
             Catch : End Try
             Application.DoEvents()
-            ProgressBar2.Refresh()
-            ProgressBar2.PerformStep()
+            ProgressBar2.Invoke(New MethodInvoker(AddressOf ProgressBar2.Refresh))
+            ProgressBar2.Invoke(New MethodInvoker(AddressOf ProgressBar2.PerformStep))
         Next
         ' The accumulated difference is divided by 1024 for the KB figure reported in BW_Reg_End,
         ' e.g. 3,145,728 becomes 3072.
@@ -949,11 +964,6 @@ formsgets:      MyLine = Nothing
             Exit Sub
         End If
         Me.Cursor = Cursors.AppStarting
-        ' This switch is process-wide. It is what lets the DoWork handlers of BW_Boot and
-        ' BW_Registry call Add_New_Title, Add_New_Item and ProgressBar2 from worker threads
-        ' without an InvalidOperationException. Turning the check back on means those calls have
-        ' to be marshalled with Invoke.
-        System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         Get_Privileges()
         RegistryHives = RegistryHive.GetRegistryHives
         Try
@@ -1232,7 +1242,7 @@ formsgets:      MyLine = Nothing
     End Sub
     ''' <summary>
     ''' Runs on a worker thread. The list and progress bar calls made here and in Optimize_Registry
-    ''' rely on the cross-thread check being disabled in OptDlg_Load.
+    ''' are carried out on the UI thread through Invoke.
     ''' </summary>
     Private Sub BW_Registry_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BW_Registry.DoWork
         Add_New_Title(helpers(2), 22)

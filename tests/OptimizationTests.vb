@@ -98,7 +98,7 @@ Friend Module Optimization
 End Module
 
 ''' <summary>
-''' One run with every option, a DSL connection (up to 2 Mbps) and the home usage; then Start
+''' One run with every option, a DSL connection (up to 4 Mbps) and the home usage; then Start
 ''' Boost again in the same window, before the restart, which is refused.
 ''' </summary>
 Public Class FullRun
@@ -111,7 +111,7 @@ Public Class FullRun
         Reset()
         SeedWindows()
         SeedHives()
-        Optimize(3, 1, True)
+        Optimize(4, 1, True)
         ' What the second Start Boost started would show within two seconds.
         Answer(DialogResult.OK, DialogResult.OK)
         Find(Of Button)(DefaultForm("Main"), "KryptonButton1").PerformClick()
@@ -177,7 +177,9 @@ Public Class OptimizationTests
     <Fact>
     Public Sub TheConnectionIsTuned()
         Assert.Equal(64, Registry.GetValue(Tcpip, "DefaultTTL", Nothing))
-        Assert.Equal(58080, Registry.GetValue(Tcpip, "GlobalMaxTcpWindowSize", Nothing))
+        Assert.Equal(69696, Registry.GetValue(Tcpip, "GlobalMaxTcpWindowSize", Nothing))
+        ' A window over 64 KB needs window scaling.
+        Assert.Equal(3, Registry.GetValue(Tcpip, "Tcp1323Opts", Nothing))
         Assert.Equal(1492, Registry.GetValue(Tcpip & "\Interfaces\{A}", "MTU", Nothing))
         Assert.Null(Registry.GetValue(Tcpip & "\Interfaces\{B}", "MTU", Nothing))
         Assert.Equal(0, Registry.GetValue(Tcpip, "EnableWsd", Nothing))

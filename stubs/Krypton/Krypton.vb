@@ -177,34 +177,8 @@ Namespace ComponentFactory.Krypton.Toolkit
         Inherits Label
     End Class
 
-    ''' <summary>
-    ''' A list box whose selection and refresh, asked for from another thread, are carried out on its
-    ''' own: Mono's X11 driver waits there for its own events and would never get them.
-    ''' </summary>
     Public Class KryptonListBox
         Inherits ListBox
-        Public Shadows Property SelectedItem As Object
-            Get
-                Return MyBase.SelectedItem
-            End Get
-            Set(ByVal value As Object)
-                If InvokeRequired Then
-                    Invoke(New Action(Of Object)(AddressOf SelectItem), value)
-                Else
-                    SelectItem(value)
-                End If
-            End Set
-        End Property
-        Private Sub SelectItem(ByVal value As Object)
-            MyBase.SelectedItem = value
-        End Sub
-        Public Overrides Sub Refresh()
-            If InvokeRequired Then
-                Invoke(New Action(AddressOf MyBase.Refresh))
-            Else
-                MyBase.Refresh()
-            End If
-        End Sub
     End Class
 
     ''' <summary>A list entry; the list shows its ShortText and LongText.</summary>
