@@ -707,7 +707,6 @@ formsgets:      MyLine = Nothing
             ' Every window size in this table is an exact multiple of the profile's MTU minus 40,
             ' e.g. 34848 = 24 × 1452, 4288 = 8 × 536 and 186880 = 128 × 1460. An index outside 0
             ' to 9 that reaches this method leaves the MTU and window at 0 and both flags False.
-            ' Prof_ttl is set where the window is over 64 KB, which needs window scaling.
             Prof_time = False
             Prof_window = 4288
             Prof_ttl = False
@@ -728,22 +727,18 @@ formsgets:      MyLine = Nothing
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 69696
-            Prof_ttl = True
         ElseIf aaa_internet_speed = 5 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 92928
-            Prof_ttl = True
         ElseIf aaa_internet_speed = 6 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 185856
-            Prof_ttl = True
         ElseIf aaa_internet_speed = 7 Then
             Prof_time = True
             Prof_mtu = 1492
             Prof_window = 371712
-            Prof_ttl = True
         ElseIf aaa_internet_speed = 8 Then
             Prof_time = False
             Prof_window = 11616
@@ -751,9 +746,10 @@ formsgets:      MyLine = Nothing
         ElseIf aaa_internet_speed = 9 Then
             Prof_time = True
             Prof_window = 186880
-            Prof_ttl = True
             Prof_mtu = 1500
         End If
+        ' A window over 64 KB needs window scaling.
+        If Prof_window > 65535 Then Prof_ttl = True
         If Prof_time = True Then
             '+++++++++++++++++++++++Set default life span of TTL for an IP-based packet to 64 Ms (Hops) ++++++'
             Add_New_Item(Main.irnt(5), "64", 11)
