@@ -66,8 +66,8 @@ Partial Class Main
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ReportsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.LanToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.GuageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.LanguageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ThemeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.Office2010BlueToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.Office2010BlackToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.Office2010SilverToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -475,7 +475,7 @@ Partial Class Main
         'ContextMenuStrip2
         '
         Me.ContextMenuStrip2.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReportsToolStripMenuItem, Me.ToolStripSeparator1, Me.LanToolStripMenuItem, Me.GuageToolStripMenuItem, Me.ToolStripSeparator5, Me.CheckForUpdatesToolStripMenuItem, Me.AboutToolStripMenuItem, Me.ExitToolStripMenuItem})
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReportsToolStripMenuItem, Me.ToolStripSeparator1, Me.LanguageToolStripMenuItem, Me.ThemeToolStripMenuItem, Me.ToolStripSeparator5, Me.CheckForUpdatesToolStripMenuItem, Me.AboutToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
         Me.ContextMenuStrip2.Size = New System.Drawing.Size(187, 148)
         '
@@ -491,20 +491,20 @@ Partial Class Main
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(183, 6)
         '
-        'LanToolStripMenuItem
+        'LanguageToolStripMenuItem
         '
-        Me.LanToolStripMenuItem.Image = My.Resources.Resources.DLL_File1
-        Me.LanToolStripMenuItem.Name = "LanToolStripMenuItem"
-        Me.LanToolStripMenuItem.Size = New System.Drawing.Size(186, 22)
-        Me.LanToolStripMenuItem.Text = "Language"
+        Me.LanguageToolStripMenuItem.Image = My.Resources.Resources.DLL_File1
+        Me.LanguageToolStripMenuItem.Name = "LanguageToolStripMenuItem"
+        Me.LanguageToolStripMenuItem.Size = New System.Drawing.Size(186, 22)
+        Me.LanguageToolStripMenuItem.Text = "Language"
         '
-        'GuageToolStripMenuItem
+        'ThemeToolStripMenuItem
         '
-        Me.GuageToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Office2010BlueToolStripMenuItem, Me.Office2010BlackToolStripMenuItem, Me.Office2010SilverToolStripMenuItem, Me.ToolStripSeparator9, Me.Office2007BlueToolStripMenuItem, Me.Office2007BlackToolStripMenuItem, Me.Office2007SilverToolStripMenuItem, Me.ToolStripSeparator7, Me.SparkleOrangeToolStripMenuItem, Me.SparklePurpleToolStripMenuItem, Me.SparkleToolStripMenuItem, Me.ToolStripSeparator8, Me.Office2003ToolStripMenuItem, Me.ProfessionalSystemToolStripMenuItem})
-        Me.GuageToolStripMenuItem.Image = My.Resources.Resources.Window_Style
-        Me.GuageToolStripMenuItem.Name = "GuageToolStripMenuItem"
-        Me.GuageToolStripMenuItem.Size = New System.Drawing.Size(186, 22)
-        Me.GuageToolStripMenuItem.Text = "Theme"
+        Me.ThemeToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Office2010BlueToolStripMenuItem, Me.Office2010BlackToolStripMenuItem, Me.Office2010SilverToolStripMenuItem, Me.ToolStripSeparator9, Me.Office2007BlueToolStripMenuItem, Me.Office2007BlackToolStripMenuItem, Me.Office2007SilverToolStripMenuItem, Me.ToolStripSeparator7, Me.SparkleOrangeToolStripMenuItem, Me.SparklePurpleToolStripMenuItem, Me.SparkleToolStripMenuItem, Me.ToolStripSeparator8, Me.Office2003ToolStripMenuItem, Me.ProfessionalSystemToolStripMenuItem})
+        Me.ThemeToolStripMenuItem.Image = My.Resources.Resources.Window_Style
+        Me.ThemeToolStripMenuItem.Name = "ThemeToolStripMenuItem"
+        Me.ThemeToolStripMenuItem.Size = New System.Drawing.Size(186, 22)
+        Me.ThemeToolStripMenuItem.Text = "Theme"
         '
         'Office2010BlueToolStripMenuItem
         '
@@ -689,8 +689,8 @@ Partial Class Main
     Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents KryptonLinkLabel2 As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
     Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents LanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GuageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LanguageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThemeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Office2010BlueToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Office2010BlackToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Office2010SilverToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

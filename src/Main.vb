@@ -36,12 +36,9 @@ Public Class Main
         Load_Latest_Report()
         Load_Theme()
 
-        Dim strArgs As String
-        strArgs = Command()
-
         ' Only an exact, single "-optok" argument matches. The form is hidden and shows the
         ' translated "loadok" text, then closes.
-        If strArgs = "-optok" Then
+        If Command() = "-optok" Then
             Me.Hide()
             KryptonMessageBox.Show(load_values(1), "Gartalin Ultimate Booster", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
@@ -238,25 +235,25 @@ Public Class Main
 
     Private Sub Load_Latest_Report()
         Dim latest As Integer = 0
-        Dim latest_Date As String = ""
+        Dim latest_file As String = ""
         Try
             For Each file As String In My.Computer.FileSystem.GetFiles(Application.StartupPath & "\Reports", Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.txt")
                 ' The dd-MM-yyyy name is compared as the number yyyyMMdd; for example
                 ' "15-12-2026.txt" becomes 20261215. The largest value wins. A name that is not
                 ' such a date throws, and the Catch ends the scan with whatever was found so far.
-                Dim FileModified As String = Date.ParseExact(My.Computer.FileSystem.GetFileInfo(file).Name.Replace(".txt", ""), "dd-MM-yyyy", Nothing).ToString("yyyyMMdd")
-                If FileModified > latest Then
-                    latest_Date = file
-                    latest = FileModified
+                Dim file_date As String = Date.ParseExact(My.Computer.FileSystem.GetFileInfo(file).Name.Replace(".txt", ""), "dd-MM-yyyy", Nothing).ToString("yyyyMMdd")
+                If file_date > latest Then
+                    latest_file = file
+                    latest = file_date
                 End If
             Next
         Catch : End Try
         ' No report found, or no Reports folder (GetFiles throws), shows the translated "never"
         ' text.
-        If latest_Date <> "" Then
+        If latest_file <> "" Then
             ' The label shows the file name with dashes turned into slashes.
-            KryptonLinkLabel2.Text = My.Computer.FileSystem.GetFileInfo(latest_Date).Name.Replace("-", "/").Replace(".txt", "")
-            last_report = latest_Date
+            KryptonLinkLabel2.Text = My.Computer.FileSystem.GetFileInfo(latest_file).Name.Replace("-", "/").Replace(".txt", "")
+            last_report = latest_file
         Else
             KryptonLinkLabel2.Text = states(6)
         End If
@@ -347,7 +344,7 @@ Public Class Main
         Me.Close()
     End Sub
 
-    Private Sub Change_Theme(ByVal sender As System.Windows.Forms.ToolStripMenuItem, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles GuageToolStripMenuItem.DropDownItemClicked
+    Private Sub Change_Theme(ByVal sender As System.Windows.Forms.ToolStripMenuItem, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ThemeToolStripMenuItem.DropDownItemClicked
         ' Stores the clicked item's text, which Load_Theme matches exactly. The theme items must
         ' therefore keep the strings Load_Theme checks. Load_Translation does not change their
         ' text.
@@ -365,7 +362,7 @@ Public Class Main
 
     Private Sub ContextMenuStrip2_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip2.Opening
         ' The menu is rebuilt on every opening, so newly added language files and reports appear.
-        Me.LanToolStripMenuItem.DropDownItems.Clear()
+        Me.LanguageToolStripMenuItem.DropDownItems.Clear()
         Try
             For Each file As String In My.Computer.FileSystem.GetFiles(Application.StartupPath & "\Languages", FileIO.SearchOption.SearchTopLevelOnly, "*.xml")
                 ' This reuses the form's xmlDoc and replaces the translation document.
@@ -373,13 +370,13 @@ Public Class Main
                 xmlDoc.Load(file)
                 ' A file is listed only if it holds exactly one MzUltimateTools/MzUltimateBooster
                 ' node. A file that fails to load ends the loop, so later files are not listed.
-                If xmlDoc.SelectNodes("MzUltimateTools/MzUltimateBooster").Count = 1 Then Me.LanToolStripMenuItem.DropDownItems.Add(My.Computer.FileSystem.GetFileInfo(file).Name.Replace(".xml", ""))
+                If xmlDoc.SelectNodes("MzUltimateTools/MzUltimateBooster").Count = 1 Then Me.LanguageToolStripMenuItem.DropDownItems.Add(My.Computer.FileSystem.GetFileInfo(file).Name.Replace(".xml", ""))
             Next
         Catch
         End Try
         Try : Check_Theme() : Catch : End Try
         Try
-            For Each c As ToolStripMenuItem In LanToolStripMenuItem.DropDownItems
+            For Each c As ToolStripMenuItem In LanguageToolStripMenuItem.DropDownItems
                 ' The current language is ticked by matching the item text, which is the file name
                 ' without ".xml".
                 If c.Text = Language Then
@@ -399,7 +396,7 @@ Public Class Main
         Catch : End Try
     End Sub
 
-    Private Sub LanToolStripMenuItem_Click(ByVal sender As System.Windows.Forms.ToolStripMenuItem, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles LanToolStripMenuItem.DropDownItemClicked
+    Private Sub LanguageToolStripMenuItem_Click(ByVal sender As System.Windows.Forms.ToolStripMenuItem, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles LanguageToolStripMenuItem.DropDownItemClicked
         Language = e.ClickedItem.Text
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Gartalin Ultimate Tools", "MzUltimateBooster_Language", e.ClickedItem.Text)
         ' Also sets the language of MzRegistryBackup, which KryptonButton2 starts.
@@ -414,7 +411,7 @@ Public Class Main
         Shell(IO.Path.Combine(Application.StartupPath, "MzUltimateToolsUpdater.exe") & " -" & Application.ProductName & " -" & Application.ProductVersion & " -" & Language, AppWinStyle.Hide, True)
     End Sub
 
-    Private Sub KryptonButton1_Options(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton3.Click
+    Private Sub KryptonButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton3.Click
         ' Shows the menu at the Settings button's top-left corner.
         ContextMenuStrip2.Show(Me.KryptonButton3, 0, 0)
     End Sub
@@ -674,8 +671,8 @@ Public Class Main
                     'menu
 
                     ReportsToolStripMenuItem.Text = x.Item("optrep").InnerText
-                    LanToolStripMenuItem.Text = x.Item("lang").InnerText
-                    GuageToolStripMenuItem.Text = x.Item("thm").InnerText
+                    LanguageToolStripMenuItem.Text = x.Item("lang").InnerText
+                    ThemeToolStripMenuItem.Text = x.Item("thm").InnerText
                     CheckForUpdatesToolStripMenuItem.Text = x.Item("upd").InnerText
                     AboutToolStripMenuItem.Text = x.Item("about").InnerText
                     ExitToolStripMenuItem.Text = x.Item("exit").InnerText
