@@ -11,7 +11,7 @@ Partial Public Class OptDlg
     Dim StrComputer As String = "."
     ''' <summary>
     ''' "." names the local computer. The object is late-bound, and its queries run in
-    ''' Detect_Cpu_Information and Detect_Grapic_Card.
+    ''' Detect_Cpu_Information and Detect_Graphic_Card.
     ''' </summary>
     Dim ObjWMIService = GetObject("winmgmts:\\" & StrComputer & "\root\cimv2")
     Dim L2cache As Integer
@@ -21,18 +21,18 @@ Partial Public Class OptDlg
     ''' Only indices 1 and 2 are used. They are filled in Load_Main_Options and shown as titles by
     ''' the two worker handlers.
     ''' </summary>
-    Dim helpers(2) As String
+    Dim worker_titles(2) As String
     Private TotalKBCleaned As Double
     Private Total_Reduced As Double
     Private Windows_Vista_7 As Boolean = False
     Private Optimization_Time As Integer
     Private services_file As String
-    Private aaa_internet_speed As Integer
-    Private aaa_services_option As Integer
-    Private aaa_boot As Integer
-    Private aaa_firefox As Integer
-    Private aaa_clean_tmp As Integer
-    Private aaa_reg_opt As Integer
+    Private internet_speed As Integer
+    Private services_option As Integer
+    Private boot_defrag As Integer
+    Private firefox_opt As Integer
+    Private clean_tmp As Integer
+    Private reg_opt As Integer
     Private opt_done As Boolean
     'registry cleaning constants
     Private Const TempFileExt As String = ".tmp"
@@ -172,9 +172,9 @@ Partial Public Class OptDlg
         Add_New_Title(Main.dtct(2), 6)
         Detect_Cpu_Information()
         ProgressBar2.PerformStep()
-        '---- Detect Grapic information---------'
+        '---- Detect Graphic information---------'
         Add_New_Title(Main.dtct(3), 7)
-        Detect_Grapic_Card()
+        Detect_Graphic_Card()
         ProgressBar2.PerformStep()
         ''----- Detect Memory informtion---------------'
         Add_New_Title(Main.dtct(4), 8)
@@ -224,7 +224,7 @@ Partial Public Class OptDlg
         End Try
     End Sub
 
-    Private Sub Detect_Grapic_Card()
+    Private Sub Detect_Graphic_Card()
         Try
             Dim objItems = ObjWMIService.ExecQuery("Select * from Win32_DisplayConfiguration")
             Dim DeviceName As String
@@ -261,15 +261,15 @@ Partial Public Class OptDlg
 
 
     Private Sub Detect_Hard_Disks()
-        Dim hard As System.IO.DriveInfo
-        For Each hard In My.Computer.FileSystem.Drives
-            If hard.DriveType = System.IO.DriveType.Fixed Then
+        Dim drive As System.IO.DriveInfo
+        For Each drive In My.Computer.FileSystem.Drives
+            If drive.DriveType = System.IO.DriveType.Fixed Then
                 ' With 500 GB total and 125 GB free, this expression gives 25.
-                Dim HDUsedSpace As String = Int(100 - CDbl(hard.TotalSize - hard.TotalFreeSpace) / hard.TotalSize * 100) & " %"
-                Dim HDVolume As String = "(" & hard.Name & ") " & hard.VolumeLabel
-                Dim HDTotalSize As String = Int((hard.TotalSize / 1048576)) & " MB"
-                Dim FormatX As String = hard.DriveFormat
-                Add_New_Item(HDVolume, Main.dtct(23) & " " & HDTotalSize & ", " & Main.dtct(24) & " " & HDUsedSpace & ", " & Main.dtct(25) & " " & FormatX, 12)
+                Dim HDFreeSpace As String = Int(100 - CDbl(drive.TotalSize - drive.TotalFreeSpace) / drive.TotalSize * 100) & " %"
+                Dim HDVolume As String = "(" & drive.Name & ") " & drive.VolumeLabel
+                Dim HDTotalSize As String = Int((drive.TotalSize / 1048576)) & " MB"
+                Dim HDFormat As String = drive.DriveFormat
+                Add_New_Item(HDVolume, Main.dtct(23) & " " & HDTotalSize & ", " & Main.dtct(24) & " " & HDFreeSpace & ", " & Main.dtct(25) & " " & HDFormat, 12)
             End If
         Next
 
@@ -344,12 +344,12 @@ Partial Public Class OptDlg
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\FileSystem", "ContigFileAllocSize", "4096", RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++ I/O page lock limit ++++++'
-        Dim TotalMemoryCombined As Integer = 0
-        If TotalMemory < 512 Then TotalMemoryCombined = 262144
-        If TotalMemory < 256 Then TotalMemoryCombined = 65536
-        If TotalMemory >= 512 Then TotalMemoryCombined = 393216
-        Add_New_Item(Main.kernelt(8), TotalMemoryCombined, 11)
-        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management", "IoPageLockLimit", TotalMemoryCombined, RegistryValueKind.DWord)
+        Dim IoPageLockLimit As Integer = 0
+        If TotalMemory < 512 Then IoPageLockLimit = 262144
+        If TotalMemory < 256 Then IoPageLockLimit = 65536
+        If TotalMemory >= 512 Then IoPageLockLimit = 393216
+        Add_New_Item(Main.kernelt(8), IoPageLockLimit, 11)
+        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management", "IoPageLockLimit", IoPageLockLimit, RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++ Always Unload DLL Form Memory++++++'
         If TotalMemory < 600 Then
@@ -368,22 +368,22 @@ Partial Public Class OptDlg
         End If
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++Additional Delayed Worker Threads && Critical Worker Threads ++++++'
-        Dim Addition1, Addition2 As Integer
+        Dim DelayedWorkerThreads, CriticalWorkerThreads As Integer
         ' Thresholds are in MB. Under 600 gives 3 delayed and 7 critical threads, under 1000 gives
         ' 7 and 12, and anything else gives 16 and 16. The report shows the critical count first.
         If TotalMemory < 600 Then
-            Addition1 = 3
-            Addition2 = 7
+            DelayedWorkerThreads = 3
+            CriticalWorkerThreads = 7
         ElseIf TotalMemory < 1000 Then
-            Addition1 = 7
-            Addition2 = 12
+            DelayedWorkerThreads = 7
+            CriticalWorkerThreads = 12
         Else
-            Addition1 = 16
-            Addition2 = 16
+            DelayedWorkerThreads = 16
+            CriticalWorkerThreads = 16
         End If
-        Add_New_Item(Main.kernelt(10), Addition2 & " \ " & Addition1 & " " & Main.kernelt(11), 11)
-        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Executive", "AdditionalDelayedWorkerThreads", Addition1, RegistryValueKind.DWord)
-        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Executive", "AdditionalCriticalWorkerThreads", Addition2, RegistryValueKind.DWord)
+        Add_New_Item(Main.kernelt(10), CriticalWorkerThreads & " \ " & DelayedWorkerThreads & " " & Main.kernelt(11), 11)
+        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Executive", "AdditionalDelayedWorkerThreads", DelayedWorkerThreads, RegistryValueKind.DWord)
+        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Session Manager\Executive", "AdditionalCriticalWorkerThreads", CriticalWorkerThreads, RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
     End Sub
 #End Region
@@ -598,7 +598,7 @@ Partial Public Class OptDlg
 
 #Region " Optimize Windows Services"
     Private Sub Optimize_Services()
-        If aaa_services_option = 3 Then Exit Sub
+        If services_option = 3 Then Exit Sub
         Try
             ' Both data files must be present even though only one is read below. If either is
             ' missing, the stage reports it and stops without touching any service.
@@ -621,18 +621,18 @@ Partial Public Class OptDlg
             Do While sr.Peek <> -1
                 MyLine = sr.ReadLine()
                 '------- This is the services selective section-------
-                If aaa_services_option = 0 AndAlso MyLine = "[_2_]" Then
+                If services_option = 0 AndAlso MyLine = "[_2_]" Then
                     ' The services file is divided by "[_N_]" marker lines. Option 0 stops at
                     ' "[_2_]", option 1 stops at "[_3_]", and option 2 reads to the end.
                     ' get_services_count applies the same stops, so both must change together.
                     Exit Sub
                 End If
-                If aaa_services_option = 1 AndAlso MyLine = "[_3_]" Then
+                If services_option = 1 AndAlso MyLine = "[_3_]" Then
                     Exit Sub
                 End If
                 ' Marker and blank lines jump to the loop tail, which acts as a continue.
-                If MyLine.StartsWith("[_") Then GoTo formsgets
-                If MyLine = "" Then GoTo formsgets
+                If MyLine.StartsWith("[_") Then GoTo next_line
+                If MyLine = "" Then GoTo next_line
                 Try
                     ' Constructing the controller does not check the name; reading DisplayName
                     ' does. A service missing on this machine throws there and is skipped without
@@ -649,7 +649,7 @@ Partial Public Class OptDlg
                     Application.DoEvents()
                 Catch
                 End Try
-formsgets:      MyLine = Nothing
+next_line:      MyLine = Nothing
             Loop
         End Using
     End Sub
@@ -665,8 +665,8 @@ formsgets:      MyLine = Nothing
                 ' The count includes marker and blank lines up to and including the stop marker,
                 ' so the bar can end short of its maximum. For example, "[_1_]", five services and
                 ' "[_2_]" with option 0 give 7 for at most 5 steps.
-                If aaa_services_option = 0 AndAlso MyLine = "[_2_]" Then Return result
-                If aaa_services_option = 1 AndAlso MyLine = "[_3_]" Then Return result
+                If services_option = 0 AndAlso MyLine = "[_2_]" Then Return result
+                If services_option = 1 AndAlso MyLine = "[_3_]" Then Return result
             Loop
         End Using
         Return result
@@ -677,8 +677,8 @@ formsgets:      MyLine = Nothing
     Private Sub Apply_Internet_Tweaks()
         Dim Prof_mtu As Integer
         Dim Prof_window As Integer
-        Dim Prof_ttl As Boolean
-        Dim Prof_time As Boolean
+        Dim Prof_window_scaling As Boolean
+        Dim Prof_default_ttl As Boolean
         Add_New_Title(Main.irnt(1), 16)
         Application.DoEvents()
         '+++++++++++++++++++++++ Name resolution provider priorities ++++++'
@@ -703,54 +703,54 @@ formsgets:      MyLine = Nothing
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Dnscache\Parameters", "MaxSOACacheEntryTtlLimit", "300", RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
         '++++++++++++++++++++++++++++++++++++++++++++++ INTERNET SPEED INTERNET SPEED INTERNET SPEED  ++++++++++++++++++++++++++++++++++++++++++++'
-        If aaa_internet_speed = 0 Then
+        If internet_speed = 0 Then
             ' Every window size in this table is an exact multiple of the profile's MTU minus 40,
             ' e.g. 34848 = 24 × 1452, 4288 = 8 × 536 and 186880 = 128 × 1460. An index outside 0
             ' to 9 that reaches this method leaves the MTU and window at 0 and both flags False.
-            Prof_time = False
+            Prof_default_ttl = False
             Prof_window = 4288
-            Prof_ttl = False
+            Prof_window_scaling = False
             Prof_mtu = 576
-        ElseIf aaa_internet_speed = 1 Then
-            Prof_time = True
+        ElseIf internet_speed = 1 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 34848
-        ElseIf aaa_internet_speed = 2 Then
-            Prof_time = True
+        ElseIf internet_speed = 2 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 46464
-        ElseIf aaa_internet_speed = 3 Then
-            Prof_time = True
+        ElseIf internet_speed = 3 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 58080
-        ElseIf aaa_internet_speed = 4 Then
-            Prof_time = True
+        ElseIf internet_speed = 4 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 69696
-        ElseIf aaa_internet_speed = 5 Then
-            Prof_time = True
+        ElseIf internet_speed = 5 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 92928
-        ElseIf aaa_internet_speed = 6 Then
-            Prof_time = True
+        ElseIf internet_speed = 6 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 185856
-        ElseIf aaa_internet_speed = 7 Then
-            Prof_time = True
+        ElseIf internet_speed = 7 Then
+            Prof_default_ttl = True
             Prof_mtu = 1492
             Prof_window = 371712
-        ElseIf aaa_internet_speed = 8 Then
-            Prof_time = False
+        ElseIf internet_speed = 8 Then
+            Prof_default_ttl = False
             Prof_window = 11616
             Prof_mtu = 1492
-        ElseIf aaa_internet_speed = 9 Then
-            Prof_time = True
+        ElseIf internet_speed = 9 Then
+            Prof_default_ttl = True
             Prof_window = 186880
             Prof_mtu = 1500
         End If
         ' A window over 64 KB needs window scaling.
-        If Prof_window > 65535 Then Prof_ttl = True
-        If Prof_time = True Then
+        If Prof_window > 65535 Then Prof_window_scaling = True
+        If Prof_default_ttl = True Then
             '+++++++++++++++++++++++Set default life span of TTL for an IP-based packet to 64 Ms (Hops) ++++++'
             Add_New_Item(Main.irnt(5), "64", 11)
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "DefaultTTL", "64", RegistryValueKind.DWord)
@@ -788,7 +788,7 @@ formsgets:      MyLine = Nothing
         My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "TcpWindowSize", Prof_window, RegistryValueKind.DWord)
         ProgressBar2.PerformStep()
         '+++++++++++++++++++++++Window scaling & TimeStamps (Important for High Speed Networks) ++++++'
-        If Prof_ttl = True Then
+        If Prof_window_scaling = True Then
             Add_New_Item(Main.irnt(8), Main.states(2), 11)
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Services\Tcpip\Parameters", "Tcp1323Opts", "3", RegistryValueKind.DWord)
         End If
@@ -857,22 +857,22 @@ formsgets:      MyLine = Nothing
 
 #Region " Optimize Registry"
     Private Sub Optimize_Registry()
-        Dim remaching As Double
+        Dim savedSize As Double
         Dim backupPath As String
         For Each hive As RegistryHive In RegistryHives
             Dim tempPath As String = (hive.Path & TempFileExt)
             Try
-                remaching = 0
+                savedSize = 0
                 ' SaveKey writes a copy of the hive to the .tmp path and returns its size through
-                ' remaching. The hive is replaced only when that copy exists and is smaller. Each
+                ' savedSize. The hive is replaced only when that copy exists and is smaller. Each
                 ' hive has its own Try, so one locked hive does not stop the rest. The .tmp files
                 ' are deleted in OptDlg_Closing and the .bak files at the next OptDlg_Load.
-                hive.SaveKey(tempPath, remaching)
-                If (remaching < hive.Size AndAlso File.Exists(tempPath)) Then
+                hive.SaveKey(tempPath, savedSize)
+                If (savedSize < hive.Size AndAlso File.Exists(tempPath)) Then
                     backupPath = (hive.Path & BackupFileExt)
                     Try
-                        Total_Reduced += Int(hive.Size - remaching)
-                        If (remaching < hive.Size) Then hive.ReplaceKey(tempPath, backupPath)
+                        Total_Reduced += Int(hive.Size - savedSize)
+                        If (savedSize < hive.Size) Then hive.ReplaceKey(tempPath, backupPath)
                     Catch
                     End Try
                 End If
@@ -891,19 +891,19 @@ formsgets:      MyLine = Nothing
 #Region " Firefox special opt"
     Private Sub Optimize_Firefox()
         Dim FirefoxPath As String = Environment.GetEnvironmentVariable("APPDATA") & "\Mozilla\Firefox\Profiles"
-        Dim temp_path As String
+        Dim profile_path As String
         Try
             If My.Computer.FileSystem.DirectoryExists(FirefoxPath) Then
                 ' Every prefs.js under the profiles folder gets a user.js written beside it,
                 ' replacing any existing one. Profiles without a prefs.js are left alone.
                 For Each foundFile As String In My.Computer.FileSystem.GetFiles(FirefoxPath, FileIO.SearchOption.SearchAllSubDirectories, "prefs.js")
-                    temp_path = foundFile
-                    temp_path = temp_path.Replace("prefs.js", "")
+                    profile_path = foundFile
+                    profile_path = profile_path.Replace("prefs.js", "")
                     Try
-                        File.Delete(temp_path & "user.js")
+                        File.Delete(profile_path & "user.js")
                     Catch
                     End Try
-                    My.Computer.FileSystem.WriteAllText(temp_path & "user.js", My.Resources.fastfast, False)
+                    My.Computer.FileSystem.WriteAllText(profile_path & "user.js", My.Resources.fastfast, False)
                 Next
             End If
         Catch
@@ -971,56 +971,56 @@ formsgets:      MyLine = Nothing
         ' 15 is the ProgressBar1 length when every optional stage runs, and each deselected option
         ' removes one. The bar starts at 1, and Optimize_End fills it to Maximum whatever the
         ' count.
-        Dim Adding As Integer = 15
-        If aaa_boot = 0 Then Adding -= 1
-        If aaa_clean_tmp = 0 Then Adding -= 1
-        If aaa_firefox = 0 Then Adding -= 1
-        If aaa_internet_speed = 10 Or aaa_internet_speed = -1 Then Adding -= 1
-        If aaa_services_option = 3 Or aaa_services_option = -1 Then Adding -= 1
-        If aaa_reg_opt = 0 Then Adding -= 1
-        If Windows_Vista_7 Then Adding -= 1
+        Dim Stages As Integer = 15
+        If boot_defrag = 0 Then Stages -= 1
+        If clean_tmp = 0 Then Stages -= 1
+        If firefox_opt = 0 Then Stages -= 1
+        If internet_speed = 10 Or internet_speed = -1 Then Stages -= 1
+        If services_option = 3 Or services_option = -1 Then Stages -= 1
+        If reg_opt = 0 Then Stages -= 1
+        If Windows_Vista_7 Then Stages -= 1
         ProgressBar1.Value = 1
-        ProgressBar1.Maximum = Adding
+        ProgressBar1.Maximum = Stages
         ProgressBar1.Refresh()
     End Sub
 
     '--- Loading user selected cleaning options
     Private Sub Load_Main_Options()
         '---- Internet speed and services
-        aaa_internet_speed = Main.KryptonComboBox1.SelectedIndex
+        internet_speed = Main.KryptonComboBox1.SelectedIndex
         ' SelectedIndex is -1 when nothing is chosen. Both -1 and 10 skip the internet stage, and
         ' both -1 and 3 skip the services stage. These rules apply both in Apply_Registry_Tweaks
         ' and in the ProgressBar1 count in OptDlg_Load.
-        aaa_services_option = Main.KryptonComboBox2.SelectedIndex
+        services_option = Main.KryptonComboBox2.SelectedIndex
         '---- Loading Temp cleaning
         If Main.KryptonCheckBox1.Checked Then
             ' Checked options are stored as -1 and unchecked ones as 0, matching the VB value of
             ' True. The later stages test for exactly -1 or 0.
-            aaa_clean_tmp = -1
+            clean_tmp = -1
         Else
-            aaa_clean_tmp = 0
+            clean_tmp = 0
         End If
         '----Boot defrag
         If Main.KryptonCheckBox2.Checked Then
-            aaa_boot = -1
+            boot_defrag = -1
         Else
-            aaa_boot = 0
+            boot_defrag = 0
         End If
         '----Registry Opt
         If Main.KryptonCheckBox3.Checked Then
-            aaa_reg_opt = -1
+            reg_opt = -1
         Else
-            aaa_reg_opt = 0
+            reg_opt = 0
         End If
         '----firefox_opt
         If Main.KryptonCheckBox5.Checked Then
-            aaa_firefox = -1
+            firefox_opt = -1
         Else
-            aaa_firefox = 0
+            firefox_opt = 0
         End If
         '-------- default helper data-----
-        helpers(1) = Main.misct(7)
-        helpers(2) = Main.misct(8)
+        worker_titles(1) = Main.misct(7)
+        worker_titles(2) = Main.misct(8)
     End Sub
 
 #End Region
@@ -1041,7 +1041,7 @@ formsgets:      MyLine = Nothing
 #End Region
 
 #Region " This is the visual form EVENTS"
-    Private Sub OptDialogSHOWN() Handles MyBase.Shown
+    Private Sub OptDlg_Shown() Handles MyBase.Shown
         ''' --- Starting the operation ---'
         Timer1.Start()
         '---------- registry backup ------------'
@@ -1137,7 +1137,7 @@ formsgets:      MyLine = Nothing
         ProgressBar1.PerformStep()
         Application.DoEvents()
         '------ Applying internet tweaks if specified by USER --'
-        If aaa_internet_speed <> 10 And aaa_internet_speed <> -1 Then
+        If internet_speed <> 10 And internet_speed <> -1 Then
             ProgressBar2.Value = 0
             ProgressBar2.Maximum = 14
             Apply_Internet_Tweaks()
@@ -1148,7 +1148,7 @@ formsgets:      MyLine = Nothing
         ''' ------ Optimize services in case if specified by USER ---'
         '''' This option can be run prior to all others')
         ''' also it doesn't require a combined value as the options are directly synchronized
-        If aaa_services_option <> 3 And aaa_services_option <> -1 Then
+        If services_option <> 3 And services_option <> -1 Then
             Optimize_Services()
             ProgressBar1.PerformStep()
             Application.DoEvents()
@@ -1160,7 +1160,7 @@ formsgets:      MyLine = Nothing
         ' progress.
         ProgressBar2.Refresh()
         Me.Cursor = Cursors.WaitCursor ' Now changing the cursor to wait to indicate operation is still going
-        If aaa_clean_tmp = -1 Then
+        If clean_tmp = -1 Then
             Add_New_Title(Main.misct(4), 19)
             Clean_Temporary_Files()
             ProgressBar1.PerformStep()
@@ -1168,7 +1168,7 @@ formsgets:      MyLine = Nothing
             Add_New_Item(Main.misct(5), TotalKBCleaned & " KB", 11)
         End If
         '---------------------------- This one is the Firefox hidden settings special : -----------------------------'
-        If aaa_firefox = -1 Then
+        If firefox_opt = -1 Then
             Add_New_Title(Main.misct(6), 20)
             Optimize_Firefox()
             ProgressBar1.PerformStep()
@@ -1176,7 +1176,7 @@ formsgets:      MyLine = Nothing
             Add_New_Item(Main.states(4), "", 11)
         End If
         '-- Running optimization process for boot files if specified by user---'
-        If aaa_boot = -1 Then
+        If boot_defrag = -1 Then
 
             ''' -----start workers---------
             BW_Boot.RunWorkerAsync()
@@ -1184,10 +1184,10 @@ formsgets:      MyLine = Nothing
             ' BW_Registry, so returning here makes the two run one after the other. Exactly one
             ' path reaches Optimize_End: the Else below when neither is selected, BW_Boot_End when
             ' only defrag runs, and BW_Reg_End when compaction runs.
-            If aaa_reg_opt = -1 Then Exit Sub
+            If reg_opt = -1 Then Exit Sub
         End If
         '-- Running optimization process for registry if specified by user---'
-        If aaa_reg_opt = -1 Then
+        If reg_opt = -1 Then
             ProgressBar2.Style = ProgressBarStyle.Continuous
             Application.DoEvents()
             ProgressBar2.Refresh()
@@ -1203,12 +1203,12 @@ formsgets:      MyLine = Nothing
             Application.DoEvents()
         Else
             '-- Now optimization is done and this is the END OF IT ----'
-            If aaa_boot = 0 And aaa_reg_opt = 0 Then Optimize_End()
+            If boot_defrag = 0 And reg_opt = 0 Then Optimize_End()
         End If
     End Sub
 
     Private Sub BW_Boot_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BW_Boot.DoWork
-        Add_New_Title(helpers(1), 21)
+        Add_New_Title(worker_titles(1), 21)
         Optimize_Boot_Files()
     End Sub
 
@@ -1221,7 +1221,7 @@ formsgets:      MyLine = Nothing
         Application.DoEvents()
         Add_New_Item(Main.states(4), "", 11)
         '-- Running optimization process for registry if specified by user---'
-        If aaa_reg_opt = -1 Then
+        If reg_opt = -1 Then
             ProgressBar2.Style = ProgressBarStyle.Continuous
             Application.DoEvents()
             ProgressBar2.Refresh()
@@ -1241,7 +1241,7 @@ formsgets:      MyLine = Nothing
     ''' are carried out on the UI thread through Invoke.
     ''' </summary>
     Private Sub BW_Registry_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BW_Registry.DoWork
-        Add_New_Title(helpers(2), 22)
+        Add_New_Title(worker_titles(2), 22)
         Optimize_Registry()
     End Sub
 
