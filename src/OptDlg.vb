@@ -46,8 +46,7 @@ Partial Public Class OptDlg
     ''' hives.
     ''' </summary>
     Private Shared Sub SetPrivilege(ByVal privilege As String)
-        Dim processToken As ProcessToken = ProcessToken.GetFromCurrentProcess()
-        processToken.Enable(privilege)
+        ProcessToken.GetFromCurrentProcess().Enable(privilege)
     End Sub
 
     ''' <summary>
@@ -58,8 +57,8 @@ Partial Public Class OptDlg
         Try
             For Each hive As RegistryHive In RegistryHives
                 Try
-                    If File.Exists((hive.Path & TempFileExt)) Then
-                        File.Delete((hive.Path & TempFileExt))
+                    If File.Exists(hive.Path & TempFileExt) Then
+                        File.Delete(hive.Path & TempFileExt)
                     End If
                 Catch
                 End Try
@@ -73,8 +72,8 @@ Partial Public Class OptDlg
     Private Sub CleanBackupFiles()
         For Each hive As RegistryHive In RegistryHives
             Try
-                If File.Exists((hive.Path & BackupFileExt)) Then
-                    File.Delete((hive.Path & BackupFileExt))
+                If File.Exists(hive.Path & BackupFileExt) Then
+                    File.Delete(hive.Path & BackupFileExt)
                 End If
             Catch
             End Try
@@ -113,7 +112,7 @@ Partial Public Class OptDlg
         My_item.Image = ImageList1.Images.Item(Icon_Index)
         KryptonListBox1.Items.Add(My_item)
         ' Selecting the newest item keeps it scrolled into view.
-        KryptonListBox1.SelectedItem() = My_item
+        KryptonListBox1.SelectedItem = My_item
         ' Every report line pauses the UI thread for 350 ms. This freezes the dialog, and the
         ' Windows stage alone adds about 7 seconds for its 20 items.
         System.Threading.Thread.Sleep(350)
@@ -132,7 +131,7 @@ Partial Public Class OptDlg
         My_item.ShortText = Title_Name
         My_item.Image = ImageList1.Images.Item(Icon_Index)
         KryptonListBox1.Items.Add(My_item)
-        KryptonListBox1.SelectedItem() = My_item
+        KryptonListBox1.SelectedItem = My_item
         ' DoEvents lets the list repaint between stages that run on the UI thread. It also
         ' dispatches any other queued input, such as a close request, in the middle of a stage.
         System.Windows.Forms.Application.DoEvents()
@@ -267,7 +266,7 @@ Partial Public Class OptDlg
                 ' With 500 GB total and 125 GB free, this expression gives 25.
                 Dim HDFreeSpace As String = Int(100 - CDbl(drive.TotalSize - drive.TotalFreeSpace) / drive.TotalSize * 100) & " %"
                 Dim HDVolume As String = "(" & drive.Name & ") " & drive.VolumeLabel
-                Dim HDTotalSize As String = Int((drive.TotalSize / 1048576)) & " MB"
+                Dim HDTotalSize As String = Int(drive.TotalSize / 1048576) & " MB"
                 Dim HDFormat As String = drive.DriveFormat
                 Add_New_Item(HDVolume, Main.dtct(23) & " " & HDTotalSize & ", " & Main.dtct(24) & " " & HDFreeSpace & ", " & Main.dtct(25) & " " & HDFormat, 12)
             End If
@@ -860,7 +859,7 @@ next_line:      MyLine = Nothing
         Dim savedSize As Double
         Dim backupPath As String
         For Each hive As RegistryHive In RegistryHives
-            Dim tempPath As String = (hive.Path & TempFileExt)
+            Dim tempPath As String = hive.Path & TempFileExt
             Try
                 savedSize = 0
                 ' SaveKey writes a copy of the hive to the .tmp path and returns its size through
@@ -868,11 +867,11 @@ next_line:      MyLine = Nothing
                 ' hive has its own Try, so one locked hive does not stop the rest. The .tmp files
                 ' are deleted in OptDlg_Closing and the .bak files at the next OptDlg_Load.
                 hive.SaveKey(tempPath, savedSize)
-                If (savedSize < hive.Size AndAlso File.Exists(tempPath)) Then
-                    backupPath = (hive.Path & BackupFileExt)
+                If savedSize < hive.Size AndAlso File.Exists(tempPath) Then
+                    backupPath = hive.Path & BackupFileExt
                     Try
                         Total_Reduced += Int(hive.Size - savedSize)
-                        If (savedSize < hive.Size) Then hive.ReplaceKey(tempPath, backupPath)
+                        If savedSize < hive.Size Then hive.ReplaceKey(tempPath, backupPath)
                     Catch
                     End Try
                 End If
@@ -897,8 +896,7 @@ next_line:      MyLine = Nothing
                 ' Every prefs.js under the profiles folder gets a user.js written beside it,
                 ' replacing any existing one. Profiles without a prefs.js are left alone.
                 For Each foundFile As String In My.Computer.FileSystem.GetFiles(FirefoxPath, FileIO.SearchOption.SearchAllSubDirectories, "prefs.js")
-                    profile_path = foundFile
-                    profile_path = profile_path.Replace("prefs.js", "")
+                    profile_path = foundFile.Replace("prefs.js", "")
                     Try
                         File.Delete(profile_path & "user.js")
                     Catch
@@ -914,30 +912,27 @@ next_line:      MyLine = Nothing
 #Region " Clean Temp Files"
     Private Sub Clean_Temporary_Files()
         Dim total1, total2, mySize As Long
-        Dim t1, t2 As String
         ' Only files directly in each folder are removed; subfolders are not searched. A file that
         ' cannot be deleted is skipped by its Catch.
         If My.Computer.FileSystem.DirectoryExists(Environment.GetEnvironmentVariable("windir") & "\Temp") Then
             For Each foundFile As String In My.Computer.FileSystem.GetFiles(Environment.GetEnvironmentVariable("windir") & "\Temp")
-                t1 = foundFile
                 Try
-                    mySize = My.Computer.FileSystem.GetFileInfo(t1).Length
+                    mySize = My.Computer.FileSystem.GetFileInfo(foundFile).Length
                     ' Zero-length files count as one byte.
                     If mySize = 0 Then mySize = 1
                     total1 += mySize
-                    File.Delete(t1)
+                    File.Delete(foundFile)
                 Catch
                 End Try
             Next
         End If
         If My.Computer.FileSystem.DirectoryExists(My.Computer.FileSystem.SpecialDirectories.Temp) Then
             For Each foundFile As String In My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.SpecialDirectories.Temp)
-                t2 = foundFile
                 Try
-                    mySize = My.Computer.FileSystem.GetFileInfo(t2).Length
+                    mySize = My.Computer.FileSystem.GetFileInfo(foundFile).Length
                     If mySize = 0 Then mySize = 1
                     total2 += mySize
-                    File.Delete(t2)
+                    File.Delete(foundFile)
                 Catch
                 End Try
             Next
@@ -1060,13 +1055,13 @@ next_line:      MyLine = Nothing
     Private Sub Write_Report()
         Try
             If Not My.Computer.FileSystem.DirectoryExists(Application.StartupPath & "\Reports") Then
-                My.Computer.FileSystem.CreateDirectory((Application.StartupPath & "\Reports"))
+                My.Computer.FileSystem.CreateDirectory(Application.StartupPath & "\Reports")
             End If
         Catch
         End Try
         ' There is one file per day, and a second run on the same day overwrites it because append
         ' is False.
-        Dim savepath As String = Application.StartupPath & "\Reports\" & Date.Today.Date.ToString("dd-MM-yyyy") & ".txt"
+        Dim savepath As String = Application.StartupPath & "\Reports\" & Date.Today.ToString("dd-MM-yyyy") & ".txt"
         Using sw As New StreamWriter(savepath, False)
             ' Every item added to the list is a KryptonListItem, which the cast in this loop
             ' relies on.
@@ -1268,7 +1263,7 @@ next_line:      MyLine = Nothing
             Shell(System.Environment.SystemDirectory & "\shutdown.exe -r -t 0", AppWinStyle.Hide, False)
             ' Windows runs a RunOnce entry once at the next logon and then removes it, so the
             ' program starts again with -optok after the restart.
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\RunOnce", "MzUltimateBooster", (Application.StartupPath & "\MzUltimateBooster.exe -optok"))
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\RunOnce", "MzUltimateBooster", Application.StartupPath & "\MzUltimateBooster.exe -optok")
         End If
         ' Set whether or not the restart was chosen.
         opt_done = True

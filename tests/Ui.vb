@@ -12,7 +12,7 @@ Friend Module TestProcess
     ''' <summary>The tests' folder, where the program and its files are.</summary>
     Public ReadOnly Folder As String = Path.GetDirectoryName(GetType(TestProcess).Assembly.Location)
 
-    ''' <summary>Runs the test named in the arguments, as a user starts the program: -optok alone is that job's test.</summary>
+    ''' <summary>Runs the test named in the arguments; -optok alone, as a user starts the program with it, runs the -optok test.</summary>
     Public Function Main(ByVal args() As String) As Integer
         If args.Length = 1 Then args = {"MainTests", "OptOkShowsTheLoadOkMessageAndCloses"}
         Dim type As Type = GetType(TestProcess).Assembly.GetType("MzUltimateBooster.Tests." & args(0))
