@@ -435,7 +435,7 @@ Public Class Main
                 ' Guards against an empty Language before the file path is built.
                 If Language = "" Or Language Is Nothing Then Language = "English"
 
-                Dim path As String = Application.StartupPath & "\Languages" & "\" & Language & ".xml"
+                Dim path As String = Application.StartupPath & "\Languages\" & Language & ".xml"
 
                 xmlDoc.Load(path)
 

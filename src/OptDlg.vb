@@ -264,7 +264,7 @@ Partial Public Class OptDlg
         For Each drive In My.Computer.FileSystem.Drives
             If drive.DriveType = System.IO.DriveType.Fixed Then
                 ' With 500 GB total and 125 GB free, this expression gives 25.
-                Dim HDFreeSpace As String = Int(100 - CDbl(drive.TotalSize - drive.TotalFreeSpace) / drive.TotalSize * 100) & " %"
+                Dim HDFreeSpace As String = Int(100 - (drive.TotalSize - drive.TotalFreeSpace) / drive.TotalSize * 100) & " %"
                 Dim HDVolume As String = "(" & drive.Name & ") " & drive.VolumeLabel
                 Dim HDTotalSize As String = Int(drive.TotalSize / 1048576) & " MB"
                 Dim HDFormat As String = drive.DriveFormat
